@@ -147,6 +147,28 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
+    ''' Refuses soil layers whose total depth exceeds the wall height. The height is read from its
+    ''' box with Val, since this may run before readinput0 and on text ckInput0 has not checked.
+    ''' </summary>
+    Private Function ckSoilH0() As Boolean
+        Dim i As Integer
+        Dim hSum As Single
+        ckSoilH0 = False
+
+        hSum = 0
+        For i = 0 To NSoil - 1
+            hSum = hSum + hs(i)
+        Next
+        If hSum > CSng(Val(txthw.Text)) Then
+            mess0.Text = " Soil > hw, not applicable..."
+            Exit Function
+        End If
+
+        ckSoilH0 = True
+
+    End Function
+
+    ''' <summary>
     ''' Call this only after ckInput0 returned True; CSng and CInt throw on text such as "Input
     ''' N/A".
     ''' </summary>
