@@ -36,7 +36,7 @@ Partial Public Class Form1
 
         ' This must run before the element ranges below, because they read Nx, Ny and Nz.
         getNxNy()
-        N = getNodeElement0(nodeX0, nodeY0, nodeZ0, i1a, i2a, i3a, i4a, e1)
+        N = getNodeElement0(nodeX0, nodeY0, nodeZ0, e1, i1a, i2a, i3a, i4a)
         Dim Fxx11, Fyy11, Fzz11, Fxy11, Fyz11, Fxz11, Fz11 As Single
         Dim Fxx22, Fyy22, Fzz22, Fxy22, Fyz22, Fxz22, Fz22 As Single
         Dim Fxx33, Fyy33, Fzz33, Fxy33, Fyz33, Fxz33, Fz33 As Single
@@ -284,7 +284,7 @@ Partial Public Class Form1
         Dim e1(2 * 715) As Integer
 
         getNxNy()
-        N = getNodeElement0(nodeX0, nodeY0, nodeZ0, i1a, i2a, i3a, i4a, e1)
+        N = getNodeElement0(nodeX0, nodeY0, nodeZ0, e1, i1a, i2a, i3a, i4a)
 
         For L = 1 To 6 * N
             Disp0(L - 1) = GP0(L)
