@@ -257,7 +257,7 @@ Partial Public Class Form1
         End If
 
         ' Only the last layer may be deleted, so the remaining layers stay contiguous.
-        If i < NSoil Then
+        If i <> NSoil Then
             mess0.Text = "Not applicable..."
             showLV0()
             Exit Sub

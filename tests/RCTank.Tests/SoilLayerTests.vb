@@ -24,6 +24,12 @@ Public Class SoilLayerTests
         Assert.Equal(2, f.lvSoil.Items.Count)
         Assert.Equal("2", f.lvSoil.Items(0).Text)
 
+        ' A number two or more past the last layer is refused too.
+        f.ddlLay.SelectedIndex = 4
+        f.bnDelete.PerformClick()
+        Assert.Equal("Not applicable...", f.mess0.Text)
+        Assert.Equal(2, f.lvSoil.Items.Count)
+
         f.txtrs.Text = "-1"
         f.bnEdit.PerformClick()
         Assert.Equal("Input N/A", f.txtrs.Text)
