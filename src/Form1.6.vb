@@ -317,6 +317,8 @@ Partial Public Class Form1
 
         'Locate the element on which ha is; 
         'The first case (for below loop)
+        ' With ha above the last border every layer lies under water, so J stays NSoil.
+        J = NSoil
         For ii = 0 To NSoil - 1
             If ii = 0 Then  '----when ii=0, no eleBorder(-1)
                 If ha <= eleBorder(ii) Then

@@ -52,5 +52,13 @@ Public Class ApplyTests
         Dim soil = Displacements(f)(6 * top - 4)
         Assert.True(water < 0, $"water {water}")
         Assert.True(soil > 0, $"soil {soil}")
+
+        ' Ground water above both layers (2 + 2.2 m): both take k0 (rs - 10) + 10 a metre.
+        f.bnunLock.PerformClick()
+        f.txtha.Text = "4.5"
+        Assert.Equal(" Pass....", ApplyTank(f, False))
+        Dim border = 0.58 * 10 + (0.58 * 8 + 10) * 2.2
+        Assert.Equal(border, CSng(CallTank(f, "getSoilLoad0", 2.0F)), 0.01)
+        Assert.Equal(border + (0.58 * 10 + 10) * 2, CSng(CallTank(f, "getSoilLoad0", 0.0F)), 0.01)
     End Sub
 End Class
