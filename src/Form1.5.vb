@@ -469,19 +469,19 @@ Partial Public Class Form1
                             DY = Format0(doActForce(3 * Node4(I - 1) - 1), 1)
                         End If
                         ' Every element writes its Node1 value at grid point (Ix-1, Iy-1).
-                        ' Elements in the last row also fill row Iy from DX, and elements in the
+                        ' Elements in the last row also fill row Iy from DY, and elements in the
                         ' last column fill column Ix from V. The final element fills the far
-                        ' corner from DY. The finished grid has one more point than there are
+                        ' corner from DX. The finished grid has one more point than there are
                         ' elements along each side.
                         zZ(Ix - 1, Iy - 1) = U
                         If Iy = Ny + 2 * Ncy Then
-                            zZ(Ix - 1, Iy) = DX
+                            zZ(Ix - 1, Iy) = DY
                         End If
                         If Ix = Nx + 2 * Ncx Then
                             zZ(Ix, Iy - 1) = V
                         End If
                         If Ix = Nx + 2 * Ncx And Iy = Ny + 2 * Ncy Then
-                            zZ(Ix, Iy) = DY
+                            zZ(Ix, Iy) = DX
                         End If
                     Next Iy
                 Next Ix
@@ -829,13 +829,13 @@ Partial Public Class Form1
                         End If
                         zZ(Ix - 1, Iy - 1) = U
                         If Iy = Nz Then
-                            zZ(Ix - 1, Iy) = DX
+                            zZ(Ix - 1, Iy) = DY
                         End If
                         If Ix = Ny Then
                             zZ(Ix, Iy - 1) = V
                         End If
                         If Ix = Ny And Iy = Nz Then
-                            zZ(Ix, Iy) = DY
+                            zZ(Ix, Iy) = DX
                         End If
                     Next Iy
                 Next Ix
@@ -1149,13 +1149,13 @@ Partial Public Class Form1
                         End If
                         zZ(Ix - 1, Iy - 1) = U
                         If Iy = Nz Then
-                            zZ(Ix - 1, Iy) = DX
+                            zZ(Ix - 1, Iy) = DY
                         End If
                         If Ix = Nx Then
                             zZ(Ix, Iy - 1) = V
                         End If
                         If Ix = Nx And Iy = Nz Then
-                            zZ(Ix, Iy) = DY
+                            zZ(Ix, Iy) = DX
                         End If
                     Next Iy
                 Next Ix
@@ -1464,13 +1464,13 @@ Partial Public Class Form1
                         End If
                         zZ(Ix - 1, Iy - 1) = U
                         If Iy = Nz Then
-                            zZ(Ix - 1, Iy) = DX
+                            zZ(Ix - 1, Iy) = DY
                         End If
                         If Ix = Ny Then
                             zZ(Ix, Iy - 1) = V
                         End If
                         If Ix = Ny And Iy = Nz Then
-                            zZ(Ix, Iy) = DY
+                            zZ(Ix, Iy) = DX
                         End If
                     Next Iy
                 Next Ix
@@ -1778,13 +1778,13 @@ Partial Public Class Form1
                         End If
                         zZ(Ix - 1, Iy - 1) = U
                         If Iy = Nz Then
-                            zZ(Ix - 1, Iy) = DX
+                            zZ(Ix - 1, Iy) = DY
                         End If
                         If Ix = Nx Then
                             zZ(Ix, Iy - 1) = V
                         End If
                         If Ix = Nx And Iy = Nz Then
-                            zZ(Ix, Iy) = DY
+                            zZ(Ix, Iy) = DX
                         End If
                     Next Iy
                 Next Ix

@@ -32,6 +32,38 @@ Public Class ViewTests
         Next
     End Sub
 
+    ''' <summary>The deflection contours drawn on wall XZ0 mirror about its centre, x = 340 on the picture.</summary>
+    <Fact>
+    Sub WallContoursAreDrawnMirrorSymmetric()
+        Dim f = StartTank()
+        Assert.Equal(" Pass....", ApplyTank(f, True))
+        f.ddlPlane.SelectedIndex = 0
+        f.ddlCase.SelectedIndex = 3
+        Dim shot As New Bitmap(680, 560)
+        Using g = Graphics.FromImage(shot)
+            g.CopyFromScreen(f.picPlan0.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+        End Using
+        ' Contour lines are the coloured pixels below the legend row; labels and grid are black.
+        Dim coloured = Function(c As Color) Math.Max(c.R, Math.Max(c.G, c.B)) - Math.Min(c.R, Math.Min(c.G, c.B)) > 40
+        Dim drawn = 0, unmatched = 0
+        For y = 60 To 558
+            For x = 2 To 677
+                Dim c = shot.GetPixel(x, y)
+                If Not coloured(c) Then Continue For
+                drawn += 1
+                Dim twin = False
+                For dx = -2 To 2
+                    For dy = -1 To 1
+                        If shot.GetPixel(679 - x + dx, y + dy).ToArgb() = c.ToArgb() Then twin = True
+                    Next
+                Next
+                If Not twin Then unmatched += 1
+            Next
+        Next
+        Assert.True(drawn > 1000, $"{drawn} contour pixels")
+        Assert.True(unmatched < drawn * 0.02, $"{unmatched} of {drawn} without a mirror twin")
+    End Sub
+
     ''' <summary>Wall XZ0 results mirror about x = Wx/2; Mxy, Qx and Fxy change sign.</summary>
     <Fact>
     Sub WallResultsAreNonZeroAndMirrorSymmetric()
