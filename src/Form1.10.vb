@@ -116,7 +116,9 @@ Partial Public Class Form1
         ' The label is placed near the center by a0 / 4 offsets and is never rotated with the
         ' line.
         Dim strFont As Font = New Font("times new roman", 9, FontStyle.Regular)
-        pic0.DrawString(str0, strFont, New SolidBrush(Color.Black), strWidth, strHeight)
+        pic0.DrawString(str0, strFont, Brushes.Black, strWidth, strHeight)
+        strFont.Dispose()
+        linePen.Dispose()
 
     End Sub
 
@@ -167,6 +169,7 @@ Partial Public Class Form1
         x3 = x1 - 2 * scl * Math.Sin(AlfaRad2)
         y3 = y1 + 2 * scl * Math.Cos(AlfaRad2)
         picP.DrawLine(linePen, x1, y1, x3, y3)
+        linePen.Dispose()
 
 
     End Sub

@@ -71,11 +71,11 @@ Partial Public Class Form1
         Dim yY(20) As Single
         'Read Input
         If Not ckInput0() Then
-            Exit Sub
+            GoTo release0
         Else
             Call readinput0()
         End If
-        If Not ckSoilH0() Then Exit Sub
+        If Not ckSoilH0() Then GoTo release0
         ' Drawing goes straight onto the control's surface rather than into a kept image. Anything
         ' that repaints picPlan0 wipes it until this method runs again. Both input checks come
         ' before this line, so rejected input leaves the previous drawing on screen.
@@ -2687,7 +2687,9 @@ Partial Public Class Form1
             ' is centred on the wall height. It must stay after the wall block.
             Dimen1(g, X0 - 120, (Y + Y3) / 2, hw * Scale, " hw = " & hw & " m", 270, 1)
         End If
-        ' Releases the pens and fonts created at the start of the method.
+        ' Releases the pens and fonts created at the start of the method, and the surface.
+release0:
+        If g IsNot Nothing Then g.Dispose()
         myPen.Dispose()
         redPen.Dispose()
         blackPen.Dispose()

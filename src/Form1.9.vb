@@ -792,6 +792,7 @@ Partial Public Class Form1
                 Next
             Next
         End If
+        pen0.Dispose()
     End Function
     Public Function Min99(ByVal v1 As Double, ByVal v2 As Double) As Double
         If v1 < v2 Then Return v1 Else Return v2
