@@ -31,17 +31,15 @@ Partial Public Class Form1
         Dim drawFont2 As System.Drawing.Font
         Dim g As System.Drawing.Graphics
         Dim myPen As Pen
-        Dim redPen As Pen
-        Dim blackPen As Pen
+        Dim greenPen As Pen
+        Dim lightBluePen As Pen
 
         drawFont0 = New Font("Arial", 10, System.Drawing.FontStyle.Bold)
         drawFont2 = New Font("Arial", 10, System.Drawing.FontStyle.Bold)
 
-        ' redPen draws in green and blackPen in light blue; these colours are what appear on
-        ' screen.
         myPen = New Pen(Color.Black, 1)
-        redPen = New Pen(Color.Green, 1)
-        blackPen = New Pen(Color.LightBlue, 1)
+        greenPen = New Pen(Color.Green, 1)
+        lightBluePen = New Pen(Color.LightBlue, 1)
         Dim thickPen As Pen = New Pen(Color.Magenta, 2)
         ' The mesh arrays hold 1431 entries (indices 0 to 1430), so the model may have at most
         ' 1431 nodes and 1431 elements. Element numbers and node numbers are both 1-based, so
@@ -2458,10 +2456,10 @@ Partial Public Class Form1
             g.DrawString("Origin", RunFont, New SolidBrush(Color.Magenta), X + 5, Y + 1)
 
             'Draw CL Wall
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
 
 
             Dimen1(g, X0, Y0 - 120, Wx * Scale, " Wx = " & Wx & " m", 180, 1)
@@ -2478,10 +2476,10 @@ Partial Public Class Form1
             X3 = X0 - Wx * Scale / 2 + tw * Scale / 1000
             Y3 = Y0 - Wy * Scale / 2 + tw * Scale / 1000
 
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
             'Elevation in X direction
 
             'draw Soil
@@ -2528,10 +2526,10 @@ Partial Public Class Form1
             X3 = X
             Y3 = Y2
 
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
 
             X = X0 + Wx * Scale / 2 - tw * Scale / 1000
             ' Y is carried over from the left wall as the slab top. This block must stay after the
@@ -2543,10 +2541,10 @@ Partial Public Class Form1
             Y2 = Y1 - hw * Scale
             X3 = X
             Y3 = Y2
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
             ' The dimension is centred over the right wall, whose faces are X and X1 at this
             ' point.
             Dimen1(g, (X + X1) / 2, Y0 - 80, tw * Scale / 1000, "  tw = " & tw & " mm", 180, 1)
@@ -2609,19 +2607,19 @@ Partial Public Class Form1
             Y1 = Y - ha * Scale
             X2 = X1 - 10 * tw * Scale / 1000
             Y2 = Y1
-            g.DrawLine(blackPen, X2, Y2, X1, Y1)
+            g.DrawLine(lightBluePen, X2, Y2, X1, Y1)
             Dimen1(g, X0 - Wx * Scale / 3, Y - ha * Scale / 2, ha * Scale, " ha = " & ha & " m", 90, 1)
             ' Three bars under the level line, 24, 16 and 8 pixels wide and 5 pixels apart,
             ' centred 14 pixels in from the line's outer end.
             X3 = X2 + 14
             Y3 = Y2 + 5
-            g.DrawLine(blackPen, X3 - 12, Y3, X3 + 12, Y3)
+            g.DrawLine(lightBluePen, X3 - 12, Y3, X3 + 12, Y3)
             X9 = X3
             Y9 = Y3 + 5
-            g.DrawLine(blackPen, X9 - 8, Y9, X9 + 8, Y9)
+            g.DrawLine(lightBluePen, X9 - 8, Y9, X9 + 8, Y9)
             X7 = X3
             Y7 = Y9 + 5
-            g.DrawLine(blackPen, X7 - 4, Y7, X7 + 4, Y7)
+            g.DrawLine(lightBluePen, X7 - 4, Y7, X7 + 4, Y7)
             'elevation in Y direction
             'draw Soil
             If Lx < hw + ts / 1000 Then
@@ -2665,10 +2663,10 @@ Partial Public Class Form1
             X3 = X
             Y3 = Y2
 
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
 
             X = X0 + Wy * Scale / 2 - tw * Scale / 1000
             Y = Y
@@ -2678,10 +2676,10 @@ Partial Public Class Form1
             Y2 = Y1 - hw * Scale
             X3 = X
             Y3 = Y2
-            g.DrawLine(redPen, X, Y, X1, Y1)
-            g.DrawLine(redPen, X1, Y1, X2, Y2)
-            g.DrawLine(redPen, X3, Y3, X2, Y2)
-            g.DrawLine(redPen, X, Y, X3, Y3)
+            g.DrawLine(greenPen, X, Y, X1, Y1)
+            g.DrawLine(greenPen, X1, Y1, X2, Y2)
+            g.DrawLine(greenPen, X3, Y3, X2, Y2)
+            g.DrawLine(greenPen, X, Y, X3, Y3)
 
             ' Y and Y3 now hold the slab top and the top of the last wall drawn, so this dimension
             ' is centred on the wall height. It must stay after the wall block.
@@ -2691,8 +2689,8 @@ Partial Public Class Form1
 release0:
         If g IsNot Nothing Then g.Dispose()
         myPen.Dispose()
-        redPen.Dispose()
-        blackPen.Dispose()
+        greenPen.Dispose()
+        lightBluePen.Dispose()
         thickPen.Dispose()
         RunFont.Dispose()
         drawFont0.Dispose()
