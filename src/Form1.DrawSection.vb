@@ -23,10 +23,10 @@ Partial Public Class Form1
         RunFont = New Font("times new roman", 7, FontStyle.Regular)
         Dim U, V, DX, DY, fW, fD As Single, Scale As Single
         Dim I, Ix, Iy As Integer
-        Dim nElement As Integer
+        Dim nNode As Integer
         Dim n1, n4 As Integer
-        Dim z1, z2, DParameter As Single
-        Dim aMax, aMin, mmmm As Single
+        Dim z1, z2, pressure As Single
+        Dim aMax, aMin, levelStep As Single
         Dim drawFont0 As System.Drawing.Font
         Dim drawFont2 As System.Drawing.Font
         Dim g As System.Drawing.Graphics
@@ -157,7 +157,7 @@ Partial Public Class Form1
                 ' getNxNy runs before the mesh is fetched and before any element range below reads
                 ' Nx, Ny, Nz, Ncx or Ncy.
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 ' The key picks which surface's results are loaded: "XY" is the base slab, "XZ0"
                 ' and "YZ0" are the walls at Y=0 and X=0, and "XZ" and "YZ" are the walls at Y=Wy
                 ' and X=Wx. The plane titles below follow the same pairing.
@@ -519,19 +519,19 @@ Partial Public Class Form1
                 ' So the lowest and highest levels each sit one step inside the extremes. Example:
                 ' aMin = -5.5 and aMax = 5.5 give a step of 1 and levels -4.5, -3.5 and so on up
                 ' to 4.5. When aMax equals aMin the step is zero and all ten levels coincide.
-                mmmm = (aMax - aMin) / 11
+                levelStep = (aMax - aMin) / 11
                 If ddlCase.SelectedIndex = 3 Then
-                    zV(0) = Format0(aMin + mmmm, 2)
+                    zV(0) = Format0(aMin + levelStep, 2)
                 Else
-                    zV(0) = Format0(aMin + mmmm, 1)
+                    zV(0) = Format0(aMin + levelStep, 1)
                 End If
                 ' Each level is built from the previous level after it has passed through Format0,
                 ' with the same second argument as the labels for this case.
                 For Ix = 1 To 9
                     If ddlCase.SelectedIndex = 3 Then
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 2)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 2)
                     Else
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 1)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 1)
                     End If
                 Next Ix
                 ' The last four arguments span grid indices 0 to Nx + 2*Ncx and 0 to Ny + 2*Ncy,
@@ -556,7 +556,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("YZ0", xDef)
                 Call getForces0("YZ0", oForce, doActForce)
                 'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
@@ -849,17 +849,17 @@ Partial Public Class Form1
                     yY(Iy - 1) = Y0 - (Iy - 1) * Sz * Scale
 
                 Next Iy
-                mmmm = (aMax - aMin) / 11
+                levelStep = (aMax - aMin) / 11
                 If ddlCase.SelectedIndex = 3 Then
-                    zV(0) = Format0(aMin + mmmm, 2)
+                    zV(0) = Format0(aMin + levelStep, 2)
                 Else
-                    zV(0) = Format0(aMin + mmmm, 1)
+                    zV(0) = Format0(aMin + levelStep, 1)
                 End If
                 For Ix = 1 To 9
                     If ddlCase.SelectedIndex = 3 Then
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 2)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 2)
                     Else
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 1)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 1)
                     End If
                 Next Ix
 
@@ -879,7 +879,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("XZ", xDef)
                 Call getForces0("XZ", oForce, doActForce)
                 'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
@@ -1167,17 +1167,17 @@ Partial Public Class Form1
 
                 Next Iy
 
-                mmmm = (aMax - aMin) / 11
+                levelStep = (aMax - aMin) / 11
                 If ddlCase.SelectedIndex = 3 Then
-                    zV(0) = Format0(aMin + mmmm, 2)
+                    zV(0) = Format0(aMin + levelStep, 2)
                 Else
-                    zV(0) = Format0(aMin + mmmm, 1)
+                    zV(0) = Format0(aMin + levelStep, 1)
                 End If
                 For Ix = 1 To 9
                     If ddlCase.SelectedIndex = 3 Then
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 2)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 2)
                     Else
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 1)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 1)
                     End If
                 Next Ix
 
@@ -1197,7 +1197,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("YZ", xDef)
                 Call getForces0("YZ", oForce, doActForce)
                 'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
@@ -1482,17 +1482,17 @@ Partial Public Class Form1
 
                 Next Iy
 
-                mmmm = (aMax - aMin) / 11
+                levelStep = (aMax - aMin) / 11
                 If ddlCase.SelectedIndex = 3 Then
-                    zV(0) = Format0(aMin + mmmm, 2)
+                    zV(0) = Format0(aMin + levelStep, 2)
                 Else
-                    zV(0) = Format0(aMin + mmmm, 1)
+                    zV(0) = Format0(aMin + levelStep, 1)
                 End If
                 For Ix = 1 To 9
                     If ddlCase.SelectedIndex = 3 Then
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 2)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 2)
                     Else
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 1)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 1)
                     End If
                 Next Ix
 
@@ -1511,7 +1511,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("XZ0", xDef)
                 Call getForces0("XZ0", oForce, doActForce)
                 'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
@@ -1795,17 +1795,17 @@ Partial Public Class Form1
                     yY(Iy - 1) = Y0 - (Iy - 1) * Sz * Scale
 
                 Next Iy
-                mmmm = (aMax - aMin) / 11
+                levelStep = (aMax - aMin) / 11
                 If ddlCase.SelectedIndex = 3 Then
-                    zV(0) = Format0(aMin + mmmm, 2)
+                    zV(0) = Format0(aMin + levelStep, 2)
                 Else
-                    zV(0) = Format0(aMin + mmmm, 1)
+                    zV(0) = Format0(aMin + levelStep, 1)
                 End If
                 For Ix = 1 To 9
                     If ddlCase.SelectedIndex = 3 Then
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 2)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 2)
                     Else
-                        zV(Ix) = Format0(zV(Ix - 1) + mmmm, 1)
+                        zV(Ix) = Format0(zV(Ix - 1) + levelStep, 1)
                     End If
                 Next Ix
 
@@ -1858,7 +1858,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + Wy * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 2 * Nx * Nz + 2 * Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
                     ' The element centre in millimetres, halfway between Node1 and the opposite
@@ -1871,15 +1871,15 @@ Partial Public Class Form1
                     If xi < 0 Or yi < 0 Or xi > Wx * 1000 Or yi > Wy * 1000 Then
                         ' The same negative sign is used for water on the slab, so the two slab
                         ' load views can be compared directly.
-                        DParameter = -1 * getSoilP0()
+                        pressure = -1 * getSoilP0()
                     Else
-                        DParameter = 0
+                        pressure = 0
                     End If
                     ' X and Y first hold the element centre for the value, then are reset to Node1
                     ' for the outline. The outline must come after the reset.
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ye(Node1(I - 1) - 1)
                     fW = Math.Abs(ye(Node3(I - 1) - 1) - ye(Node1(I - 1) - 1))
@@ -1900,7 +1900,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 ' Wall at X=0: the same element block as the results view for plane 3.
                 For I = 2 * Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz
@@ -1911,10 +1911,10 @@ Partial Public Class Form1
                     ' The load is looked up at the mean z of Node1 and Node4. Dividing the sum by
                     ' 2000 halves it and converts millimetres to metres. Example: z = 1000 and
                     ' 2000 mm give 1.5 m.
-                    DParameter = getSoilLoad0((z1 + z2) / 2000)
+                    pressure = getSoilLoad0((z1 + z2) / 2000)
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * ye(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -1936,7 +1936,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + Ny * Nz
                     n1 = Node1(I - 1)
@@ -1946,10 +1946,10 @@ Partial Public Class Form1
                     ' Soil signs on the walls: positive on the walls at X=0 and Y=0, negative on
                     ' the walls at X=Wx and Y=Wy. Opposite walls therefore carry opposite signs.
                     ' The water branch uses the reverse sign on each wall.
-                    DParameter = -1 * getSoilLoad0((z1 + z2) / 2000)
+                    pressure = -1 * getSoilLoad0((z1 + z2) / 2000)
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -1971,17 +1971,17 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = Nx * Nz + 1 To Nx * Nz + Ny * Nz
                     n1 = Node1(I - 1)
                     n4 = Node4(I - 1)
                     z1 = ze(n1 - 1)
                     z2 = ze(n4 - 1)
-                    DParameter = -1 * getSoilLoad0((z1 + z2) / 2000)
+                    pressure = -1 * getSoilLoad0((z1 + z2) / 2000)
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * ye(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2002,17 +2002,17 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 1 To Nx * Nz
                     n1 = Node1(I - 1)
                     n4 = Node4(I - 1)
                     z1 = ze(n1 - 1)
                     z2 = ze(n4 - 1)
-                    DParameter = getSoilLoad0((z1 + z2) / 2000)
+                    pressure = getSoilLoad0((z1 + z2) / 2000)
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2037,7 +2037,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + Wy * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 2 * Nx * Nz + 2 * Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
                     xi = (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
@@ -2045,15 +2045,15 @@ Partial Public Class Form1
                     ' The reverse of the soil test: water acts only inside the footprint, and
                     ' overhang elements get zero.
                     If xi < 0 Or yi < 0 Or xi > Wx * 1000 Or yi > Wy * 1000 Then
-                        DParameter = 0
+                        pressure = 0
                     Else
                         ' Full-depth water pressure at 10 kPa per metre of hw, negated. Example:
                         ' hw = 4 m gives -40. Slab loads are negative for both soil and water.
-                        DParameter = -1 * hw * 10
+                        pressure = -1 * hw * 10
                     End If
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ye(Node1(I - 1) - 1)
                     fW = Math.Abs(ye(Node3(I - 1) - 1) - ye(Node1(I - 1) - 1))
@@ -2074,7 +2074,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 2 * Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz
                     n1 = Node1(I - 1)
@@ -2085,10 +2085,10 @@ Partial Public Class Form1
                     ' mean height. Example: hw = 4 m and a mean height of 1.5 m give (4 - 1.5) *
                     ' 10 = 25, written as -25 on this wall. An element whose mean height is above
                     ' hw gets the opposite sign, because the difference is not clipped.
-                    DParameter = -1 * (hw - (z1 + z2) / 2000) * 10
+                    pressure = -1 * (hw - (z1 + z2) / 2000) * 10
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * ye(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2110,7 +2110,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + Ny * Nz
                     n1 = Node1(I - 1)
@@ -2119,10 +2119,10 @@ Partial Public Class Form1
                     z2 = ze(n4 - 1)
                     ' Water is positive on the walls at Y=Wy and X=Wx and negative at Y=0 and X=0.
                     ' On every wall the water sign is the opposite of the soil sign.
-                    DParameter = (hw - (z1 + z2) / 2000) * 10
+                    pressure = (hw - (z1 + z2) / 2000) * 10
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2143,17 +2143,17 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = Nx * Nz + 1 To Nx * Nz + Ny * Nz
                     n1 = Node1(I - 1)
                     n4 = Node4(I - 1)
                     z1 = ze(n1 - 1)
                     z2 = ze(n4 - 1)
-                    DParameter = (hw - (z1 + z2) / 2000) * 10
+                    pressure = (hw - (z1 + z2) / 2000) * 10
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * ye(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2174,17 +2174,17 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 1 To Nx * Nz
                     n1 = Node1(I - 1)
                     n4 = Node4(I - 1)
                     z1 = ze(n1 - 1)
                     z2 = ze(n4 - 1)
-                    DParameter = -1 * (hw - (z1 + z2) / 2000) * 10
+                    pressure = -1 * (hw - (z1 + z2) / 2000) * 10
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
-                    g.DrawString(Format0(DParameter, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
+                    g.DrawString(Format0(pressure, 0), RunFont, New SolidBrush(Color.Magenta), X, Y - 2)
                     X = X0 + Scale * xe(Node1(I - 1) - 1)
                     Y = Y0 - Scale * ze(Node1(I - 1) - 1)
                     fW = Math.Abs(ze(Node3(I - 1) - 1) - ze(Node1(I - 1) - 1))
@@ -2209,7 +2209,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + Wy * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 2 * Nx * Nz + 2 * Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
                     ' The element centre is the midpoint of Node1 and Node3.
@@ -2254,7 +2254,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 For I = 2 * Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz
 
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
@@ -2293,7 +2293,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 For I = Nx * Nz + Ny * Nz + 1 To 2 * Nx * Nz + Ny * Nz
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
                     Y = Y0 - Scale * (ze(Node1(I - 1) - 1) + ze(Node3(I - 1) - 1)) / 2
@@ -2329,7 +2329,7 @@ Partial Public Class Form1
                 X0 = X0 - Wy * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = Nx * Nz + 1 To Nx * Nz + Ny * Nz
                     X = X0 + Scale * (ye(Node1(I - 1) - 1) + ye(Node3(I - 1) - 1)) / 2
@@ -2367,7 +2367,7 @@ Partial Public Class Form1
                 X0 = X0 - Wx * 1000 / 2 * Scale
                 Y0 = Y0 + hw * 1000 / 2 * Scale
                 Call getNxNy()
-                nElement = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
+                nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
 
                 For I = 1 To Nx * Nz
                     X = X0 + Scale * (xe(Node1(I - 1) - 1) + xe(Node3(I - 1) - 1)) / 2
