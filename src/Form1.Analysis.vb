@@ -3,7 +3,7 @@ Imports System.Math
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Thermal"
+#Region "Analysis"
 
     Private Sub action0()
         ' These fixed bounds cap nodes and elements at 1431 each; ePnt and ePnt0 need 6*i+1 to
@@ -16,7 +16,7 @@ Partial Public Class Form1
         Dim x1 As Single, y1 As Single, z1 As Single, x2 As Single, y2 As Single, z2 As Single, x3 As Single, y3 As Single
         Dim z3 As Single, x4 As Single, y4 As Single, z4 As Single
         Dim twc As Single
-        Dim KK(23, 23) As Double, Area0 As Single, Heat0 As Single
+        Dim KK(23, 23) As Double, Area0 As Single, rw As Single
         Dim coltype0 As String
         Dim Sol0 As Single, Pn As Integer
         Dim ePnt(8600), ePnt0(8600) As Integer
@@ -129,7 +129,7 @@ Partial Public Class Form1
             GK0(ePnt0(3 + 6 * (k - 1))) = GK0(ePnt0(3 + 6 * (k - 1))) + Area0 * kc / 4000000.0
         Next
 
-        'for global thermal stiffness matrix
+        'for global stiffness matrix
 
         For j = 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
             L = Ele1(j - 1)
@@ -233,8 +233,8 @@ Partial Public Class Form1
                 Next
             Next
         Next
-        ' Heat0 scales every water term, both wall pressure and slab weight.
-        Heat0 = 10
+        ' rw, the unit weight of water, scales every water term, both wall pressure and slab weight.
+        rw = 10
         Pn = 6 * i
         ' GP0 is a class field and must already hold at least 6*i+1 entries; only 1 to 6*i are
         ' cleared.
@@ -242,7 +242,7 @@ Partial Public Class Form1
             GP0(j) = 0
         Next
 
-        'for global thermal force vector
+        'for global force vector
         For j = 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
             L = Ele1(j - 1)
             m = Ele2(j - 1)
@@ -290,26 +290,26 @@ Partial Public Class Form1
                     ' times the units of hw, Wx and Wy, so dividing z1+z4 by 2000 gives that mean.
                     ' Example: hw 3, z1+z4 2000, Area0 250000 give 250000*2*10/4000 = 1250 per
                     ' node.
-                    GP0(6 * L - 4) = GP0(6 * L - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000 'kN
-                    GP0(6 * m - 4) = GP0(6 * m - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * n - 4) = GP0(6 * n - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * ua - 4) = GP0(6 * ua - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
+                    GP0(6 * L - 4) = GP0(6 * L - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000 'kN
+                    GP0(6 * m - 4) = GP0(6 * m - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * n - 4) = GP0(6 * n - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * ua - 4) = GP0(6 * ua - 4) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
                 ElseIf (j > Nx * Nz) And (j <= Nx * Nz + Ny * Nz) Then
-                    GP0(6 * L - 5) = GP0(6 * L - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000 'kN
-                    GP0(6 * m - 5) = GP0(6 * m - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * n - 5) = GP0(6 * n - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * ua - 5) = GP0(6 * ua - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
+                    GP0(6 * L - 5) = GP0(6 * L - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000 'kN
+                    GP0(6 * m - 5) = GP0(6 * m - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * n - 5) = GP0(6 * n - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * ua - 5) = GP0(6 * ua - 5) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
                 ElseIf (j > Nx * Nz + Ny * Nz) And (j <= 2 * Nx * Nz + Ny * Nz) Then
                     ' Opposite faces take opposite signs for the same pressure.
-                    GP0(6 * L - 4) = GP0(6 * L - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000 'kN
-                    GP0(6 * m - 4) = GP0(6 * m - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * n - 4) = GP0(6 * n - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * ua - 4) = GP0(6 * ua - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
+                    GP0(6 * L - 4) = GP0(6 * L - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000 'kN
+                    GP0(6 * m - 4) = GP0(6 * m - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * n - 4) = GP0(6 * n - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * ua - 4) = GP0(6 * ua - 4) + 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
                 ElseIf (j > 2 * Nx * Nz + Ny * Nz) And (j <= 2 * Nx * Nz + 2 * Ny * Nz) Then
-                    GP0(6 * L - 5) = GP0(6 * L - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000 'kN
-                    GP0(6 * m - 5) = GP0(6 * m - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * n - 5) = GP0(6 * n - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
-                    GP0(6 * ua - 5) = GP0(6 * ua - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * Heat0 / 4000
+                    GP0(6 * L - 5) = GP0(6 * L - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000 'kN
+                    GP0(6 * m - 5) = GP0(6 * m - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * n - 5) = GP0(6 * n - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
+                    GP0(6 * ua - 5) = GP0(6 * ua - 5) - 1 * Area0 * (hw - (z1 + z4) / 2000.0) * rw / 4000
                 Else
                     x = (x1 + x3) / 2
                     y = (y1 + y3) / 2
@@ -321,10 +321,10 @@ Partial Public Class Form1
                         GP0(6 * n - 3) = GP0(6 * n - 3) + 0
                         GP0(6 * ua - 3) = GP0(6 * ua - 3) + 0
                     Else
-                        GP0(6 * L - 3) = GP0(6 * L - 3) - Area0 * hw * Heat0 / 4000.0  'kN
-                        GP0(6 * m - 3) = GP0(6 * m - 3) - Area0 * hw * Heat0 / 4000.0
-                        GP0(6 * n - 3) = GP0(6 * n - 3) - Area0 * hw * Heat0 / 4000.0
-                        GP0(6 * ua - 3) = GP0(6 * ua - 3) - Area0 * hw * Heat0 / 4000.0
+                        GP0(6 * L - 3) = GP0(6 * L - 3) - Area0 * hw * rw / 4000.0  'kN
+                        GP0(6 * m - 3) = GP0(6 * m - 3) - Area0 * hw * rw / 4000.0
+                        GP0(6 * n - 3) = GP0(6 * n - 3) - Area0 * hw * rw / 4000.0
+                        GP0(6 * ua - 3) = GP0(6 * ua - 3) - Area0 * hw * rw / 4000.0
                     End If
                 End If
             Else
