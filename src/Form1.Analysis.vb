@@ -8,8 +8,8 @@ Partial Public Class Form1
     Private Sub action0()
         ' These fixed bounds cap nodes and elements at 1431 each; ePnt and ePnt0 need 6*i+1 to
         ' stay within 8600.
-        Dim Nod1(1430), Nod2(1430), Nod(1430) As Single, Ele0(1430), Ele1(1430), Ele2(1430) As Integer
-        Dim Ele4(1430), Ele5(1430) As Integer
+        Dim NodeX(1430), NodeY(1430), NodeZ(1430) As Single, NodeYN(1430), ENode1(1430), ENode2(1430) As Integer
+        Dim ENode3(1430), ENode4(1430) As Integer
         Dim i As Integer, j As Integer, k As Integer, L As Integer, m As Integer
         Dim n As Integer, ua As Integer, Lm As Integer
         Dim x As Single, y As Single
@@ -25,7 +25,7 @@ Partial Public Class Form1
         readinput0()
         getNxNy()
         ' The return value is the node count; each node carries 6 DOFs.
-        i = getNodeElement0(Nod1, Nod2, Nod, Ele0, Ele1, Ele2, Ele4, Ele5)
+        i = getNodeElement0(NodeX, NodeY, NodeZ, NodeYN, ENode1, ENode2, ENode3, ENode4)
         For k = 1 To i
             If k = 1 Then
                 ePnt0(1 + 6 * (k - 1)) = 1
@@ -41,25 +41,25 @@ Partial Public Class Form1
                 ' node missed here leaves a column too short for the off-diagonal writes below.
                 ua = k
                 For j = 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
-                    If Ele1(j - 1) = k Then
-                        If Ele2(j - 1) < k And Ele2(j - 1) < ua Then ua = Ele2(j - 1)
-                        If Ele4(j - 1) < k And Ele4(j - 1) < ua Then ua = Ele4(j - 1)
-                        If Ele5(j - 1) < k And Ele5(j - 1) < ua Then ua = Ele5(j - 1)
+                    If ENode1(j - 1) = k Then
+                        If ENode2(j - 1) < k And ENode2(j - 1) < ua Then ua = ENode2(j - 1)
+                        If ENode3(j - 1) < k And ENode3(j - 1) < ua Then ua = ENode3(j - 1)
+                        If ENode4(j - 1) < k And ENode4(j - 1) < ua Then ua = ENode4(j - 1)
                     End If
-                    If Ele2(j - 1) = k Then
-                        If Ele1(j - 1) < k And Ele1(j - 1) < ua Then ua = Ele1(j - 1)
-                        If Ele4(j - 1) < k And Ele4(j - 1) < ua Then ua = Ele4(j - 1)
-                        If Ele5(j - 1) < k And Ele5(j - 1) < ua Then ua = Ele5(j - 1)
+                    If ENode2(j - 1) = k Then
+                        If ENode1(j - 1) < k And ENode1(j - 1) < ua Then ua = ENode1(j - 1)
+                        If ENode3(j - 1) < k And ENode3(j - 1) < ua Then ua = ENode3(j - 1)
+                        If ENode4(j - 1) < k And ENode4(j - 1) < ua Then ua = ENode4(j - 1)
                     End If
-                    If Ele4(j - 1) = k Then
-                        If Ele2(j - 1) < k And Ele2(j - 1) < ua Then ua = Ele2(j - 1)
-                        If Ele1(j - 1) < k And Ele1(j - 1) < ua Then ua = Ele1(j - 1)
-                        If Ele5(j - 1) < k And Ele5(j - 1) < ua Then ua = Ele5(j - 1)
+                    If ENode3(j - 1) = k Then
+                        If ENode2(j - 1) < k And ENode2(j - 1) < ua Then ua = ENode2(j - 1)
+                        If ENode1(j - 1) < k And ENode1(j - 1) < ua Then ua = ENode1(j - 1)
+                        If ENode4(j - 1) < k And ENode4(j - 1) < ua Then ua = ENode4(j - 1)
                     End If
-                    If Ele5(j - 1) = k Then
-                        If Ele2(j - 1) < k And Ele2(j - 1) < ua Then ua = Ele2(j - 1)
-                        If Ele4(j - 1) < k And Ele4(j - 1) < ua Then ua = Ele4(j - 1)
-                        If Ele1(j - 1) < k And Ele1(j - 1) < ua Then ua = Ele1(j - 1)
+                    If ENode4(j - 1) = k Then
+                        If ENode2(j - 1) < k And ENode2(j - 1) < ua Then ua = ENode2(j - 1)
+                        If ENode3(j - 1) < k And ENode3(j - 1) < ua Then ua = ENode3(j - 1)
+                        If ENode1(j - 1) < k And ENode1(j - 1) < ua Then ua = ENode1(j - 1)
                     End If
                 Next
                 For m = 1 To 6
@@ -88,42 +88,42 @@ Partial Public Class Form1
         Next
         ' for global stiness matrix and force vector
         For j = 2 * Nx * Nz + 2 * Ny * Nz + 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
-            L = Ele1(j - 1)
-            m = Ele2(j - 1)
-            n = Ele4(j - 1)
-            ua = Ele5(j - 1)
-            x1 = Nod1(L - 1)
-            y1 = Nod2(L - 1)
-            z1 = Nod(L - 1)
-            x2 = Nod1(m - 1)
-            y2 = Nod2(m - 1)
-            z2 = Nod(m - 1)
-            x3 = Nod1(n - 1)
-            y3 = Nod2(n - 1)
-            z3 = Nod(n - 1)
-            x4 = Nod1(ua - 1)
-            y4 = Nod2(ua - 1)
-            z4 = Nod(ua - 1)
+            L = ENode1(j - 1)
+            m = ENode2(j - 1)
+            n = ENode3(j - 1)
+            ua = ENode4(j - 1)
+            x1 = NodeX(L - 1)
+            y1 = NodeY(L - 1)
+            z1 = NodeZ(L - 1)
+            x2 = NodeX(m - 1)
+            y2 = NodeY(m - 1)
+            z2 = NodeZ(m - 1)
+            x3 = NodeX(n - 1)
+            y3 = NodeY(n - 1)
+            z3 = NodeZ(n - 1)
+            x4 = NodeX(ua - 1)
+            y4 = NodeY(ua - 1)
+            z4 = NodeZ(ua - 1)
 
             ' Slab elements only: node 2 lies along x and node 4 along y from node 1, so this is
             ' the plan area.
             Area0 = Abs(x2 - x1) * Abs(y4 - y1)
-            k = Ele1(j - 1)
+            k = ENode1(j - 1)
             ' A quarter of the area goes to each corner node as a spring from kc. The horizontal
             ' DOFs get 1/1000 of the vertical value. Example: Area0 250000 and kc 10 give 0.625
             ' vertically and 0.000625 horizontally.
             GK0(ePnt0(1 + 6 * (k - 1))) = GK0(ePnt0(1 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(2 + 6 * (k - 1))) = GK0(ePnt0(2 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(3 + 6 * (k - 1))) = GK0(ePnt0(3 + 6 * (k - 1))) + Area0 * kc / 4000000.0
-            k = Ele2(j - 1)
+            k = ENode2(j - 1)
             GK0(ePnt0(1 + 6 * (k - 1))) = GK0(ePnt0(1 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(2 + 6 * (k - 1))) = GK0(ePnt0(2 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(3 + 6 * (k - 1))) = GK0(ePnt0(3 + 6 * (k - 1))) + Area0 * kc / 4000000.0
-            k = Ele4(j - 1)
+            k = ENode3(j - 1)
             GK0(ePnt0(1 + 6 * (k - 1))) = GK0(ePnt0(1 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(2 + 6 * (k - 1))) = GK0(ePnt0(2 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(3 + 6 * (k - 1))) = GK0(ePnt0(3 + 6 * (k - 1))) + Area0 * kc / 4000000.0
-            k = Ele5(j - 1)
+            k = ENode4(j - 1)
             GK0(ePnt0(1 + 6 * (k - 1))) = GK0(ePnt0(1 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(2 + 6 * (k - 1))) = GK0(ePnt0(2 + 6 * (k - 1))) + Area0 * kc / 4000000.0 / 1000
             GK0(ePnt0(3 + 6 * (k - 1))) = GK0(ePnt0(3 + 6 * (k - 1))) + Area0 * kc / 4000000.0
@@ -132,28 +132,28 @@ Partial Public Class Form1
         'for global stiffness matrix
 
         For j = 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
-            L = Ele1(j - 1)
-            m = Ele2(j - 1)
-            n = Ele4(j - 1)
-            ua = Ele5(j - 1)
+            L = ENode1(j - 1)
+            m = ENode2(j - 1)
+            n = ENode3(j - 1)
+            ua = ENode4(j - 1)
             ' Wall elements use tw, slab elements ts.
             If (j <= 2 * Nx * Nz + 2 * Ny * Nz) Then
                 twc = tw
             Else
                 twc = ts
             End If
-            x1 = Nod1(L - 1)
-            y1 = Nod2(L - 1)
-            z1 = Nod(L - 1)
-            x2 = Nod1(m - 1)
-            y2 = Nod2(m - 1)
-            z2 = Nod(m - 1)
-            x3 = Nod1(n - 1)
-            y3 = Nod2(n - 1)
-            z3 = Nod(n - 1)
-            x4 = Nod1(ua - 1)
-            y4 = Nod2(ua - 1)
-            z4 = Nod(ua - 1)
+            x1 = NodeX(L - 1)
+            y1 = NodeY(L - 1)
+            z1 = NodeZ(L - 1)
+            x2 = NodeX(m - 1)
+            y2 = NodeY(m - 1)
+            z2 = NodeZ(m - 1)
+            x3 = NodeX(n - 1)
+            y3 = NodeY(n - 1)
+            z3 = NodeZ(n - 1)
+            x4 = NodeX(ua - 1)
+            y4 = NodeY(ua - 1)
+            z4 = NodeZ(ua - 1)
 
             ' Elements are numbered face by face: XZ0, YZ, XZ, YZ0, each Nx*Nz or Ny*Nz long, then
             ' the base slab including the Ncx and Ncy strips. Every element-range test in this
@@ -170,27 +170,27 @@ Partial Public Class Form1
                 coltype0 = "XY"
             End If
             getKK(coltype0, twc, x1, y1, z1, x2, y2, z2, x3, y3, z3, x4, y4, z4, KK)
-            ' Local nodes 1 to 4 of KK follow the order Ele1, Ele2, Ele4, Ele5, the same order
-            ' used everywhere here.
+            ' Local nodes 1 to 4 of KK follow the order ENode1, ENode2, ENode3, ENode4, the same
+            ' order used everywhere here.
             For k = 1 To 4
                 If k = 1 Then
-                    L = Ele1(j - 1)
+                    L = ENode1(j - 1)
                 ElseIf k = 2 Then
-                    L = Ele2(j - 1)
+                    L = ENode2(j - 1)
                 ElseIf k = 3 Then
-                    L = Ele4(j - 1)
+                    L = ENode3(j - 1)
                 Else
-                    L = Ele5(j - 1)
+                    L = ENode4(j - 1)
                 End If
                 For m = 1 To 4
                     If m = 1 Then
-                        Lm = Ele1(j - 1)
+                        Lm = ENode1(j - 1)
                     ElseIf m = 2 Then
-                        Lm = Ele2(j - 1)
+                        Lm = ENode2(j - 1)
                     ElseIf m = 3 Then
-                        Lm = Ele4(j - 1)
+                        Lm = ENode3(j - 1)
                     Else
-                        Lm = Ele5(j - 1)
+                        Lm = ENode4(j - 1)
                     End If
                     If k = m Then
                         ' Diagonal block: offset r under DOF d of the node holds its coupling with
@@ -244,22 +244,22 @@ Partial Public Class Form1
 
         'for global force vector
         For j = 1 To 2 * Nx * Nz + 2 * Ny * Nz + (Nx + 2 * Ncx) * (Ny + 2 * Ncy)
-            L = Ele1(j - 1)
-            m = Ele2(j - 1)
-            n = Ele4(j - 1)
-            ua = Ele5(j - 1)
-            x1 = Nod1(L - 1)
-            y1 = Nod2(L - 1)
-            z1 = Nod(L - 1)
-            x2 = Nod1(m - 1)
-            y2 = Nod2(m - 1)
-            z2 = Nod(m - 1)
-            x3 = Nod1(n - 1)
-            y3 = Nod2(n - 1)
-            z3 = Nod(n - 1)
-            x4 = Nod1(ua - 1)
-            y4 = Nod2(ua - 1)
-            z4 = Nod(ua - 1)
+            L = ENode1(j - 1)
+            m = ENode2(j - 1)
+            n = ENode3(j - 1)
+            ua = ENode4(j - 1)
+            x1 = NodeX(L - 1)
+            y1 = NodeY(L - 1)
+            z1 = NodeZ(L - 1)
+            x2 = NodeX(m - 1)
+            y2 = NodeY(m - 1)
+            z2 = NodeZ(m - 1)
+            x3 = NodeX(n - 1)
+            y3 = NodeY(n - 1)
+            z3 = NodeZ(n - 1)
+            x4 = NodeX(ua - 1)
+            y4 = NodeY(ua - 1)
+            z4 = NodeZ(ua - 1)
 
             If (j <= Nx * Nz) Then
                 twc = tw
