@@ -17,7 +17,7 @@ Partial Public Class Form1
         Dim z3 As Single, x4 As Single, y4 As Single, z4 As Single
         Dim twc As Single
         Dim KK(23, 23) As Double, Area0 As Single, rw As Single
-        Dim coltype0 As String
+        Dim face0 As String
         Dim Sol0 As Single, Pn As Integer
         Dim ePnt(8600), ePnt0(8600) As Integer
         Dim GK0(50000000) As Double, Jr0 As Integer
@@ -159,17 +159,17 @@ Partial Public Class Form1
             ' the base slab including the Ncx and Ncy strips. Every element-range test in this
             ' routine depends on that order.
             If (j <= Nx * Nz) Then
-                coltype0 = "XZ0"
+                face0 = "XZ0"
             ElseIf (j > Nx * Nz) And (j <= Nx * Nz + Ny * Nz) Then
-                coltype0 = "YZ"
+                face0 = "YZ"
             ElseIf (j > Nx * Nz + Ny * Nz) And (j <= 2 * Nx * Nz + Ny * Nz) Then
-                coltype0 = "XZ"
+                face0 = "XZ"
             ElseIf (j > 2 * Nx * Nz + Ny * Nz) And (j <= 2 * Nx * Nz + 2 * Ny * Nz) Then
-                coltype0 = "YZ0"
+                face0 = "YZ0"
             Else
-                coltype0 = "XY"
+                face0 = "XY"
             End If
-            getKK(coltype0, twc, x1, y1, z1, x2, y2, z2, x3, y3, z3, x4, y4, z4, KK)
+            getKK(face0, twc, x1, y1, z1, x2, y2, z2, x3, y3, z3, x4, y4, z4, KK)
             ' Local nodes 1 to 4 of KK follow the order ENode1, ENode2, ENode3, ENode4, the same
             ' order used everywhere here.
             For k = 1 To 4
