@@ -18,9 +18,9 @@ Partial Public Class Form1
         Dim twc As Single
         Dim KK(23, 23) As Double, Area0 As Single, rw As Single
         Dim face0 As String
-        Dim Sol0 As Single, Pn As Integer
+        Dim Sol0 As Single
         Dim ePnt(8600), ePnt0(8600) As Integer
-        Dim GK0(50000000) As Double, Jr0 As Integer
+        Dim GK0(50000000) As Double
 
         readinput0()
         getNxNy()
@@ -235,10 +235,9 @@ Partial Public Class Form1
         Next
         ' rw, the unit weight of water, scales every water term, both wall pressure and slab weight.
         rw = 10
-        Pn = 6 * i
         ' GP0 is a class field and must already hold at least 6*i+1 entries; only 1 to 6*i are
         ' cleared.
-        For j = 1 To Pn
+        For j = 1 To 6 * i
             GP0(j) = 0
         Next
 
@@ -372,8 +371,7 @@ Partial Public Class Form1
 
         ' ColSol gets the profile-stored matrix, its diagonal pointers and 6*i equations. A
         ' positive return is reported as a pass, anything else as a fail.
-        Jr0 = ColSol(GK0, GP0, ePnt0, 6 * i)
-        If Jr0 > 0 Then
+        If ColSol(GK0, GP0, ePnt0, 6 * i) > 0 Then
             mess0.Text = " Pass...."
         Else
             mess0.Text = " Doesn't Pass...."
