@@ -1,5 +1,3 @@
-Imports System.Math
-Imports System.Management
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
