@@ -5,7 +5,7 @@ Partial Public Class Form1
 
 
     '**************************************************
-    'Get forces in the three faces when uniform temperature applied
+    'Get the moments, shears and membrane forces at the nodes of one face
     '**************************************************
     Private Sub getForces0(ByVal str1 As String, ByVal Force0() As Double, ByVal FXY0() As Double)
 
@@ -13,7 +13,7 @@ Partial Public Class Form1
         ' elements of the face named by str1. Force0 must hold at least 5*N entries and FXY0 at
         ' least 3*N.
         Dim Disp0(8600) As Double  'array to store the global displacement vector
-        Dim SE0(23, 23) As Double
+        Dim Lamta0(23, 23) As Double
         Dim D0(23) As Double
         Dim FN0(23) As Double
         ' Node and element arrays here run from 0 to 1430, so the mesh can have no more than 1431
@@ -92,12 +92,12 @@ Partial Public Class Form1
             y4 = nodeY0(a4 - 1)
             f4 = nodeZ0(a4 - 1)
 
-            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, SE0)
+            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, Lamta0)
 
             'find the displacement vector
             For L = 0 To 5
                 ' The 24-entry element vector holds six values per corner, in the order a1, a2,
-                ' a3, a4, to line up with the rows and columns of SE0.
+                ' a3, a4, to line up with the rows and columns of Lamta0.
                 D0(L) = Disp0(6 * a1 - 6 + L)
             Next
             For L = 0 To 5
@@ -112,7 +112,7 @@ Partial Public Class Form1
             For L = 0 To 23
                 FN0(L) = 0
                 For m = 0 To 23
-                    FN0(L) = FN0(L) + SE0(L, m) * D0(m)
+                    FN0(L) = FN0(L) + Lamta0(L, m) * D0(m)
                 Next
             Next
 
@@ -258,14 +258,14 @@ Partial Public Class Form1
 
     End Sub
     '******************************************************************
-    'find the deformation due to uniform temperature for new x,y,z coord
+    'find the out-of-plane deflection at the nodes of one face
     '******************************************************************
     Private Sub getDef0(ByVal str1 As String, ByVal Def0() As Double)
 
         ' Fills Def0 with one value per node: the average, over the elements touching that node,
-        ' of the third of its six entries in SE0 times D0. Def0 must hold at least N entries.
+        ' of the third of its six entries in Lamta0 times D0. Def0 must hold at least N entries.
         Dim Disp0(8600) As Double   'array to store the global displacement vector
-        Dim SE0(23, 23) As Double   'stiffness matrix for a tetrahedral element 
+        Dim Lamta0(23, 23) As Double
         Dim D0(23) As Double
         Dim FN0(23) As Double
         Dim noEL(2 * 715) As Integer
@@ -332,7 +332,7 @@ Partial Public Class Form1
             y4 = nodeY0(a4 - 1)
             f4 = nodeZ0(a4 - 1)
 
-            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, SE0)
+            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, Lamta0)
             'find the displacement vector
             For L = 0 To 5
                 D0(L) = Disp0(6 * a1 - 6 + L)
@@ -350,7 +350,7 @@ Partial Public Class Form1
             For L = 0 To 23
                 FN0(L) = 0
                 For m = 0 To 23
-                    FN0(L) = FN0(L) + SE0(L, m) * D0(m)
+                    FN0(L) = FN0(L) + Lamta0(L, m) * D0(m)
                 Next
             Next
 
