@@ -35,10 +35,10 @@ Partial Public Class Form1
         ' This must run before the element ranges below, because they read Nx, Ny and Nz.
         getNxNy()
         N = getNodeElement0(nodeX0, nodeY0, nodeZ0, e1, i1a, i2a, i3a, i4a)
-        Dim Fxx11, Fyy11, Fzz11, Fxy11, Fyz11, Fxz11, Fz11 As Single
-        Dim Fxx22, Fyy22, Fzz22, Fxy22, Fyz22, Fxz22, Fz22 As Single
-        Dim Fxx33, Fyy33, Fzz33, Fxy33, Fyz33, Fxz33, Fz33 As Single
-        Dim Fxx44, Fyy44, Fzz44, Fxy44, Fyz44, Fxz44, Fz44 As Single
+        Dim Mx1, My1, Mxy1, Qy, Fy1, Fx1, Fxy1 As Single
+        Dim Mx2, My2, Mxy2, Qx, Fy2, Fx2, Fxy2 As Single
+        Dim Mx3, My3, Mxy3, Fy3, Fx3, Fxy3 As Single
+        Dim Mx4, My4, Mxy4, Fy4, Fx4, Fxy4 As Single
         ' GP0 is read from index 1 and Disp0 from index 0, so node a owns the six values
         ' Disp0(6a-6) to Disp0(6a-1).
         For L = 1 To 6 * N
@@ -127,112 +127,112 @@ Partial Public Class Form1
             If ((LL <= Nx * Nz) Or ((LL > Nx * Nz + Ny * Nz) And (LL <= 2 * Nx * Nz + Ny * Nz))) Then
                 thk = tw
 
-                getMM(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxx11, Fyy11, Fzz11)
-                getMM(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxx22, Fyy22, Fzz22)
-                getMM(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxx33, Fyy33, Fzz33)
-                getMM(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxx44, Fyy44, Fzz44)
+                getMM(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx1, My1, Mxy1)
+                getMM(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx2, My2, Mxy2)
+                getMM(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx3, My3, Mxy3)
+                getMM(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx4, My4, Mxy4)
 
-                getQQ(thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxy11, Fxy22)
-                getFXY(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxz11, Fyz11, Fz11)
-                getFXY(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxz22, Fyz22, Fz22)
-                getFXY(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxz33, Fyz33, Fz33)
-                getFXY(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fxz44, Fyz44, Fz44)
+                getQQ(thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Qy, Qx)
+                getFXY(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx1, Fy1, Fxy1)
+                getFXY(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx2, Fy2, Fxy2)
+                getFXY(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx3, Fy3, Fxy3)
+                getFXY(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx4, Fy4, Fxy4)
             ElseIf ((LL > Nx * Nz) And (LL <= Nx * Nz + Ny * Nz) Or (LL > 2 * Nx * Nz + Ny * Nz) And (LL <= 2 * Nx * Nz + 2 * Ny * Nz)) Then
                 thk = tw
 
-                getMM(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxx11, Fyy11, Fzz11)
-                getMM(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxx22, Fyy22, Fzz22)
-                getMM(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxx33, Fyy33, Fzz33)
-                getMM(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxx44, Fyy44, Fzz44)
+                getMM(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx1, My1, Mxy1)
+                getMM(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx2, My2, Mxy2)
+                getMM(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx3, My3, Mxy3)
+                getMM(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx4, My4, Mxy4)
 
-                getQQ(thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxy11, Fxy22)
-                getFXY(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxz11, Fyz11, Fz11)
-                getFXY(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxz22, Fyz22, Fz22)
-                getFXY(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxz33, Fyz33, Fz33)
-                getFXY(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fxz44, Fyz44, Fz44)
+                getQQ(thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Qy, Qx)
+                getFXY(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx1, Fy1, Fxy1)
+                getFXY(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx2, Fy2, Fxy2)
+                getFXY(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx3, Fy3, Fxy3)
+                getFXY(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx4, Fy4, Fxy4)
             Else
                 thk = ts
 
-                getMM(1, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxx11, Fyy11, Fzz11)
-                getMM(2, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxx22, Fyy22, Fzz22)
-                getMM(3, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxx33, Fyy33, Fzz33)
-                getMM(4, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxx44, Fyy44, Fzz44)
+                getMM(1, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Mx1, My1, Mxy1)
+                getMM(2, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Mx2, My2, Mxy2)
+                getMM(3, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Mx3, My3, Mxy3)
+                getMM(4, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Mx4, My4, Mxy4)
 
-                getQQ(thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxy11, Fxy22)
-                getFXY(1, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxz11, Fyz11, Fz11)
-                getFXY(2, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxz22, Fyz22, Fz22)
-                getFXY(3, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxz33, Fyz33, Fz33)
-                getFXY(4, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fxz44, Fyz44, Fz44)
+                getQQ(thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Qy, Qx)
+                getFXY(1, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fx1, Fy1, Fxy1)
+                getFXY(2, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fx2, Fy2, Fxy2)
+                getFXY(3, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fx3, Fy3, Fxy3)
+                getFXY(4, thk, FN0, x1, y1, x2, y2, x3, y3, x4, y4, Fx4, Fy4, Fxy4)
             End If
 
             ' The weights 1+sqrt(3)/2, -1/2, 1-sqrt(3)/2 and -1/2 add up to 1, so if the four
             ' values are equal, the corner gets that same value. The largest weight moves to match
             ' the corner: point 1 for a1, point 2 for a2, point 3 for a3 and point 4 for a4.
-            f4x = Fxx11 * 1.8660254 + Fxx22 * (-0.5) + Fxx33 * 0.1339745 + Fxx44 * (-0.5)
-            f4y = Fyy11 * 1.8660254 + Fyy22 * (-0.5) + Fyy33 * 0.1339745 + Fyy44 * (-0.5)
-            f4z = Fzz11 * 1.8660254 + Fzz22 * (-0.5) + Fzz33 * 0.1339745 + Fzz44 * (-0.5)
-            ' Only the first three of the five entries per node are divided by 1000. Fxy11 and
-            ' Fxy22 are added as they come, with no corner weighting.
+            f4x = Mx1 * 1.8660254 + Mx2 * (-0.5) + Mx3 * 0.1339745 + Mx4 * (-0.5)
+            f4y = My1 * 1.8660254 + My2 * (-0.5) + My3 * 0.1339745 + My4 * (-0.5)
+            f4z = Mxy1 * 1.8660254 + Mxy2 * (-0.5) + Mxy3 * 0.1339745 + Mxy4 * (-0.5)
+            ' Only the first three of the five entries per node are divided by 1000. Qy and
+            ' Qx are added as they come, with no corner weighting.
             Force0(5 * a1 - 5) = Force0(5 * a1 - 5) + f4x / 1000.0
             Force0(5 * a1 - 4) = Force0(5 * a1 - 4) + f4y / 1000.0
             Force0(5 * a1 - 3) = Force0(5 * a1 - 3) + f4z / 1000.0
-            Force0(5 * a1 - 2) = Force0(5 * a1 - 2) + Fxy11
-            Force0(5 * a1 - 1) = Force0(5 * a1 - 1) + Fxy22
+            Force0(5 * a1 - 2) = Force0(5 * a1 - 2) + Qy
+            Force0(5 * a1 - 1) = Force0(5 * a1 - 1) + Qx
 
             ' These use the same corner weights as above, but FXY0 entries are not divided by
             ' 1000.
-            f4x = Fxz11 * 1.8660254 + Fxz22 * (-0.5) + Fxz33 * 0.1339745 + Fxz44 * (-0.5)
-            f4y = Fyz11 * 1.8660254 + Fyz22 * (-0.5) + Fyz33 * 0.1339745 + Fyz44 * (-0.5)
-            f4z = Fz11 * 1.8660254 + Fz22 * (-0.5) + Fz33 * 0.1339745 + Fz44 * (-0.5)
+            f4x = Fx1 * 1.8660254 + Fx2 * (-0.5) + Fx3 * 0.1339745 + Fx4 * (-0.5)
+            f4y = Fy1 * 1.8660254 + Fy2 * (-0.5) + Fy3 * 0.1339745 + Fy4 * (-0.5)
+            f4z = Fxy1 * 1.8660254 + Fxy2 * (-0.5) + Fxy3 * 0.1339745 + Fxy4 * (-0.5)
             FXY0(3 * a1 - 3) = FXY0(3 * a1 - 3) + f4x
             FXY0(3 * a1 - 2) = FXY0(3 * a1 - 2) + f4y
             FXY0(3 * a1 - 1) = FXY0(3 * a1 - 1) + f4z
 
 
-            f4x = Fxx11 * (-0.5) + Fxx22 * 1.8660254 + Fxx33 * (-0.5) + Fxx44 * 0.1339745
-            f4y = Fyy11 * (-0.5) + Fyy22 * 1.8660254 + Fyy33 * (-0.5) + Fyy44 * 0.1339745
-            f4z = Fzz11 * (-0.5) + Fzz22 * 1.8660254 + Fzz33 * (-0.5) + Fzz44 * 0.1339745
+            f4x = Mx1 * (-0.5) + Mx2 * 1.8660254 + Mx3 * (-0.5) + Mx4 * 0.1339745
+            f4y = My1 * (-0.5) + My2 * 1.8660254 + My3 * (-0.5) + My4 * 0.1339745
+            f4z = Mxy1 * (-0.5) + Mxy2 * 1.8660254 + Mxy3 * (-0.5) + Mxy4 * 0.1339745
             Force0(5 * a2 - 5) = Force0(5 * a2 - 5) + f4x / 1000.0
             Force0(5 * a2 - 4) = Force0(5 * a2 - 4) + f4y / 1000.0
             Force0(5 * a2 - 3) = Force0(5 * a2 - 3) + f4z / 1000.0
-            Force0(5 * a2 - 2) = Force0(5 * a2 - 2) + Fxy11
-            Force0(5 * a2 - 1) = Force0(5 * a2 - 1) + Fxy22
+            Force0(5 * a2 - 2) = Force0(5 * a2 - 2) + Qy
+            Force0(5 * a2 - 1) = Force0(5 * a2 - 1) + Qx
 
-            f4x = Fxz11 * (-0.5) + Fxz22 * 1.8660254 + Fxz33 * (-0.5) + Fxz44 * 0.1339745
-            f4y = Fyz11 * (-0.5) + Fyz22 * 1.8660254 + Fyz33 * (-0.5) + Fyz44 * 0.1339745
-            f4z = Fz11 * (-0.5) + Fz22 * 1.8660254 + Fz33 * (-0.5) + Fz44 * 0.1339745
+            f4x = Fx1 * (-0.5) + Fx2 * 1.8660254 + Fx3 * (-0.5) + Fx4 * 0.1339745
+            f4y = Fy1 * (-0.5) + Fy2 * 1.8660254 + Fy3 * (-0.5) + Fy4 * 0.1339745
+            f4z = Fxy1 * (-0.5) + Fxy2 * 1.8660254 + Fxy3 * (-0.5) + Fxy4 * 0.1339745
             FXY0(3 * a2 - 3) = FXY0(3 * a2 - 3) + f4x
             FXY0(3 * a2 - 2) = FXY0(3 * a2 - 2) + f4y
             FXY0(3 * a2 - 1) = FXY0(3 * a2 - 1) + f4z
 
-            f4x = Fxx11 * 0.1339745 + Fxx22 * (-0.5) + Fxx33 * 1.8660254 + Fxx44 * (-0.5)
-            f4y = Fyy11 * 0.1339745 + Fyy22 * (-0.5) + Fyy33 * 1.8660254 + Fyy44 * (-0.5)
-            f4z = Fzz11 * 0.1339745 + Fzz22 * (-0.5) + Fzz33 * 1.8660254 + Fzz44 * (-0.5)
+            f4x = Mx1 * 0.1339745 + Mx2 * (-0.5) + Mx3 * 1.8660254 + Mx4 * (-0.5)
+            f4y = My1 * 0.1339745 + My2 * (-0.5) + My3 * 1.8660254 + My4 * (-0.5)
+            f4z = Mxy1 * 0.1339745 + Mxy2 * (-0.5) + Mxy3 * 1.8660254 + Mxy4 * (-0.5)
             Force0(5 * a3 - 5) = Force0(5 * a3 - 5) + f4x / 1000.0
             Force0(5 * a3 - 4) = Force0(5 * a3 - 4) + f4y / 1000.0
             Force0(5 * a3 - 3) = Force0(5 * a3 - 3) + f4z / 1000.0
-            Force0(5 * a3 - 2) = Force0(5 * a3 - 2) + Fxy11
-            Force0(5 * a3 - 1) = Force0(5 * a3 - 1) + Fxy22
+            Force0(5 * a3 - 2) = Force0(5 * a3 - 2) + Qy
+            Force0(5 * a3 - 1) = Force0(5 * a3 - 1) + Qx
 
-            f4x = Fxz11 * 0.1339745 + Fxz22 * (-0.5) + Fxz33 * 1.8660254 + Fxz44 * (-0.5)
-            f4y = Fyz11 * 0.1339745 + Fyz22 * (-0.5) + Fyz33 * 1.8660254 + Fyz44 * (-0.5)
-            f4z = Fz11 * 0.1339745 + Fz22 * (-0.5) + Fz33 * 1.8660254 + Fz44 * (-0.5)
+            f4x = Fx1 * 0.1339745 + Fx2 * (-0.5) + Fx3 * 1.8660254 + Fx4 * (-0.5)
+            f4y = Fy1 * 0.1339745 + Fy2 * (-0.5) + Fy3 * 1.8660254 + Fy4 * (-0.5)
+            f4z = Fxy1 * 0.1339745 + Fxy2 * (-0.5) + Fxy3 * 1.8660254 + Fxy4 * (-0.5)
             FXY0(3 * a3 - 3) = FXY0(3 * a3 - 3) + f4x
             FXY0(3 * a3 - 2) = FXY0(3 * a3 - 2) + f4y
             FXY0(3 * a3 - 1) = FXY0(3 * a3 - 1) + f4z
 
-            f4x = Fxx11 * (-0.5) + Fxx22 * 0.1339745 + Fxx33 * (-0.5) + Fxx44 * 1.8660254
-            f4y = Fyy11 * (-0.5) + Fyy22 * 0.1339745 + Fyy33 * (-0.5) + Fyy44 * 1.8660254
-            f4z = Fzz11 * (-0.5) + Fzz22 * 0.1339745 + Fzz33 * (-0.5) + Fzz44 * 1.8660254
+            f4x = Mx1 * (-0.5) + Mx2 * 0.1339745 + Mx3 * (-0.5) + Mx4 * 1.8660254
+            f4y = My1 * (-0.5) + My2 * 0.1339745 + My3 * (-0.5) + My4 * 1.8660254
+            f4z = Mxy1 * (-0.5) + Mxy2 * 0.1339745 + Mxy3 * (-0.5) + Mxy4 * 1.8660254
             Force0(5 * a4 - 5) = Force0(5 * a4 - 5) + f4x / 1000.0
             Force0(5 * a4 - 4) = Force0(5 * a4 - 4) + f4y / 1000.0
             Force0(5 * a4 - 3) = Force0(5 * a4 - 3) + f4z / 1000.0
-            Force0(5 * a4 - 2) = Force0(5 * a4 - 2) + Fxy11
-            Force0(5 * a4 - 1) = Force0(5 * a4 - 1) + Fxy22
+            Force0(5 * a4 - 2) = Force0(5 * a4 - 2) + Qy
+            Force0(5 * a4 - 1) = Force0(5 * a4 - 1) + Qx
 
-            f4x = Fxz11 * (-0.5) + Fxz22 * 0.1339745 + Fxz33 * (-0.5) + Fxz44 * 1.8660254
-            f4y = Fyz11 * (-0.5) + Fyz22 * 0.1339745 + Fyz33 * (-0.5) + Fyz44 * 1.8660254
-            f4z = Fz11 * (-0.5) + Fz22 * 0.1339745 + Fz33 * (-0.5) + Fz44 * 1.8660254
+            f4x = Fx1 * (-0.5) + Fx2 * 0.1339745 + Fx3 * (-0.5) + Fx4 * 1.8660254
+            f4y = Fy1 * (-0.5) + Fy2 * 0.1339745 + Fy3 * (-0.5) + Fy4 * 1.8660254
+            f4z = Fxy1 * (-0.5) + Fxy2 * 0.1339745 + Fxy3 * (-0.5) + Fxy4 * 1.8660254
             FXY0(3 * a4 - 3) = FXY0(3 * a4 - 3) + f4x
             FXY0(3 * a4 - 2) = FXY0(3 * a4 - 2) + f4y
             FXY0(3 * a4 - 1) = FXY0(3 * a4 - 1) + f4z
