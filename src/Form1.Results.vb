@@ -21,7 +21,7 @@ Partial Public Class Form1
         Dim noEL(2 * 715) As Integer
 
         Dim m, i, j, k, L, s1, s2, a1, a2, a3, a4, LL, N, N1, N2, I1, I2 As Integer
-        Dim x1, y1, x2, y2, x3, y3, x4, y4, f1, f2, f3, f4, f4x, f4y, f4z, thk As Single
+        Dim x1, y1, x2, y2, x3, y3, x4, y4, z1, z2, z3, z4, f4x, f4y, f4z, thk As Single
         Dim nodeX0(2 * 715) As Single
         Dim nodeY0(2 * 715) As Single
         Dim nodeZ0(2 * 715) As Single
@@ -81,18 +81,18 @@ Partial Public Class Form1
             a4 = i4a(LL - 1)
             x1 = nodeX0(a1 - 1)
             y1 = nodeY0(a1 - 1)
-            f1 = nodeZ0(a1 - 1)
+            z1 = nodeZ0(a1 - 1)
             x2 = nodeX0(a2 - 1)
             y2 = nodeY0(a2 - 1)
-            f2 = nodeZ0(a2 - 1)
+            z2 = nodeZ0(a2 - 1)
             x3 = nodeX0(a3 - 1)
             y3 = nodeY0(a3 - 1)
-            f3 = nodeZ0(a3 - 1)
+            z3 = nodeZ0(a3 - 1)
             x4 = nodeX0(a4 - 1)
             y4 = nodeY0(a4 - 1)
-            f4 = nodeZ0(a4 - 1)
+            z4 = nodeZ0(a4 - 1)
 
-            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, Lamta0)
+            Trans0(x1, y1, z1, x2, y2, z2, x4, y4, z4, Lamta0)
 
             'find the displacement vector
             For L = 0 To 5
@@ -127,29 +127,29 @@ Partial Public Class Form1
             If ((LL <= Nx * Nz) Or ((LL > Nx * Nz + Ny * Nz) And (LL <= 2 * Nx * Nz + Ny * Nz))) Then
                 thk = tw
 
-                getMM(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx1, My1, Mxy1)
-                getMM(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx2, My2, Mxy2)
-                getMM(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx3, My3, Mxy3)
-                getMM(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Mx4, My4, Mxy4)
+                getMM(1, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Mx1, My1, Mxy1)
+                getMM(2, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Mx2, My2, Mxy2)
+                getMM(3, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Mx3, My3, Mxy3)
+                getMM(4, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Mx4, My4, Mxy4)
 
-                getQQ(thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Qy, Qx)
-                getFXY(1, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx1, Fy1, Fxy1)
-                getFXY(2, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx2, Fy2, Fxy2)
-                getFXY(3, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx3, Fy3, Fxy3)
-                getFXY(4, thk, FN0, x1, f1, x2, f2, x3, f3, x4, f4, Fx4, Fy4, Fxy4)
+                getQQ(thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Qy, Qx)
+                getFXY(1, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Fx1, Fy1, Fxy1)
+                getFXY(2, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Fx2, Fy2, Fxy2)
+                getFXY(3, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Fx3, Fy3, Fxy3)
+                getFXY(4, thk, FN0, x1, z1, x2, z2, x3, z3, x4, z4, Fx4, Fy4, Fxy4)
             ElseIf ((LL > Nx * Nz) And (LL <= Nx * Nz + Ny * Nz) Or (LL > 2 * Nx * Nz + Ny * Nz) And (LL <= 2 * Nx * Nz + 2 * Ny * Nz)) Then
                 thk = tw
 
-                getMM(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx1, My1, Mxy1)
-                getMM(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx2, My2, Mxy2)
-                getMM(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx3, My3, Mxy3)
-                getMM(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Mx4, My4, Mxy4)
+                getMM(1, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Mx1, My1, Mxy1)
+                getMM(2, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Mx2, My2, Mxy2)
+                getMM(3, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Mx3, My3, Mxy3)
+                getMM(4, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Mx4, My4, Mxy4)
 
-                getQQ(thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Qy, Qx)
-                getFXY(1, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx1, Fy1, Fxy1)
-                getFXY(2, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx2, Fy2, Fxy2)
-                getFXY(3, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx3, Fy3, Fxy3)
-                getFXY(4, thk, FN0, y1, f1, y2, f2, y3, f3, y4, f4, Fx4, Fy4, Fxy4)
+                getQQ(thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Qy, Qx)
+                getFXY(1, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Fx1, Fy1, Fxy1)
+                getFXY(2, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Fx2, Fy2, Fxy2)
+                getFXY(3, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Fx3, Fy3, Fxy3)
+                getFXY(4, thk, FN0, y1, z1, y2, z2, y3, z3, y4, z4, Fx4, Fy4, Fxy4)
             Else
                 thk = ts
 
@@ -271,7 +271,7 @@ Partial Public Class Form1
         Dim noEL(2 * 715) As Integer
 
         Dim m, i, j, k, L, s1, s2, a1, a2, a3, a4, LL, N, N1, N2, I1, I2 As Integer
-        Dim x1, y1, x2, y2, x3, y3, x4, y4, f1, f2, f3, f4, thk As Single
+        Dim x1, y1, x2, y2, x3, y3, x4, y4, z1, z2, z3, z4, thk As Single
         Dim nodeX0(2 * 715) As Single
         Dim nodeY0(2 * 715) As Single
         Dim nodeZ0(2 * 715) As Single
@@ -321,18 +321,18 @@ Partial Public Class Form1
             a4 = i4a(LL - 1)
             x1 = nodeX0(a1 - 1)
             y1 = nodeY0(a1 - 1)
-            f1 = nodeZ0(a1 - 1)
+            z1 = nodeZ0(a1 - 1)
             x2 = nodeX0(a2 - 1)
             y2 = nodeY0(a2 - 1)
-            f2 = nodeZ0(a2 - 1)
+            z2 = nodeZ0(a2 - 1)
             x3 = nodeX0(a3 - 1)
             y3 = nodeY0(a3 - 1)
-            f3 = nodeZ0(a3 - 1)
+            z3 = nodeZ0(a3 - 1)
             x4 = nodeX0(a4 - 1)
             y4 = nodeY0(a4 - 1)
-            f4 = nodeZ0(a4 - 1)
+            z4 = nodeZ0(a4 - 1)
 
-            Trans0(x1, y1, f1, x2, y2, f2, x4, y4, f4, Lamta0)
+            Trans0(x1, y1, z1, x2, y2, z2, x4, y4, z4, Lamta0)
             'find the displacement vector
             For L = 0 To 5
                 D0(L) = Disp0(6 * a1 - 6 + L)
