@@ -208,8 +208,7 @@ Partial Public Class Form1
         ReDim eleBorder(4)
         Dim ii, J As Integer
 
-        Dim jj As Integer
-        Dim x, hi As Single
+        Dim x As Single
 
         Dim p() As Single: ReDim p(5)
 
@@ -292,7 +291,6 @@ Partial Public Class Form1
         ReDim eleBorder(4)
         Dim ii, J As Integer
 
-        Dim jj As Integer
         Dim x, hi As Single
 
         Dim p() As Single : ReDim p(5)

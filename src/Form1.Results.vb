@@ -20,7 +20,7 @@ Partial Public Class Form1
         ' nodes and 1431 elements.
         Dim noEL(2 * 715) As Integer
 
-        Dim m, i, j, k, L, s1, s2, a1, a2, a3, a4, LL, N, N1, N2, I1, I2 As Integer
+        Dim m, i, L, a1, a2, a3, a4, LL, N, N1, N2 As Integer
         Dim x1, y1, x2, y2, x3, y3, x4, y4, z1, z2, z3, z4, f4x, f4y, f4z, thk As Single
         Dim nodeX0(2 * 715) As Single
         Dim nodeY0(2 * 715) As Single
@@ -270,7 +270,7 @@ Partial Public Class Form1
         Dim FN0(23) As Double
         Dim noEL(2 * 715) As Integer
 
-        Dim m, i, j, k, L, s1, s2, a1, a2, a3, a4, LL, N, N1, N2, I1, I2 As Integer
+        Dim m, L, a1, a2, a3, a4, LL, N, N1, N2 As Integer
         Dim x1, y1, x2, y2, x3, y3, x4, y4, z1, z2, z3, z4, thk As Single
         Dim nodeX0(2 * 715) As Single
         Dim nodeY0(2 * 715) As Single
