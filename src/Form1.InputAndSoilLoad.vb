@@ -212,9 +212,8 @@ Partial Public Class Form1
 
         Dim p() As Single: ReDim p(5)
 
-        Dim a, zSum, q1 As Single
-        getSoilP0 = 10
-        a = getSoilP0
+        Dim rw, zSum, q1 As Single
+        rw = 10
 
         zSum = 0
         For ii = 0 To 4 : zSum = zSum + hs(ii) : Next
@@ -262,13 +261,13 @@ Partial Public Class Form1
                     x = ha - eleBorder(ii - 1)
                 End If
                 q1 = p(ii + 1) + rs(ii) * (hs(ii) - x)
-                p(ii) = q1 + (rs(ii) - a) * x + a * x
+                p(ii) = q1 + (rs(ii) - rw) * x + rw * x
 
             Else
                 If ii > J Then
                     p(ii) = p(ii + 1) + rs(ii) * hs(ii)
                 Else
-                    p(ii) = p(ii + 1) + (rs(ii) - a) * hs(ii) + a * hs(ii)
+                    p(ii) = p(ii + 1) + (rs(ii) - rw) * hs(ii) + rw * hs(ii)
                 End If
             End If
         Next ii
@@ -285,7 +284,7 @@ Partial Public Class Form1
 
 
         ' Builds layer values as getSoilP0 does, but scaled by k0, with layers and parts on the ha
-        ' side of J using k0*(rs - a) plus a per unit depth. It then interpolates linearly inside
+        ' side of J using k0*(rs - rw) plus rw per unit depth. It then interpolates linearly inside
         ' the layer holding z0. The same NSoil and hs limits apply.
         Dim eleBorder() As Single
         ReDim eleBorder(4)
@@ -295,9 +294,9 @@ Partial Public Class Form1
 
         Dim p() As Single : ReDim p(5)
 
-        Dim a, zSum, CC, q1 As Single
+        Dim rw, zSum, CC, q1 As Single
 
-        a = 10
+        rw = 10
 
         zSum = 0
         For ii = 0 To 4 : zSum = zSum + hs(ii) : Next
@@ -344,13 +343,13 @@ Partial Public Class Form1
                     x = ha - eleBorder(ii - 1)
                 End If
                 q1 = p(ii + 1) + k0 * rs(ii) * (hs(ii) - x)
-                p(ii) = q1 + k0 * (rs(ii) - a) * x + a * x
+                p(ii) = q1 + k0 * (rs(ii) - rw) * x + rw * x
 
             Else
                 If ii > J Then
                     p(ii) = p(ii + 1) + k0 * rs(ii) * hs(ii)
                 Else
-                    p(ii) = p(ii + 1) + k0 * (rs(ii) - a) * hs(ii) + a * hs(ii)
+                    p(ii) = p(ii + 1) + k0 * (rs(ii) - rw) * hs(ii) + rw * hs(ii)
 
                 End If
             End If
