@@ -25,16 +25,16 @@ Partial Public Class Form1
         End If
 
 
-        Dim strWidth As Single
+        Dim strX As Single
         Dim a0 As Single = scl
-        Dim What As Integer
-        What = 0
+        Dim arrowsInside As Integer
+        arrowsInside = 0
 
         ' Arrowheads go inside the span, pointing outward, only when b exceeds four arrow lengths.
         ' Otherwise they go outside, pointing inward, each with a tail of length scl. With scl =
         ' 7, b must exceed 28.
         If b > a0 * 4 Then
-            What = 1
+            arrowsInside = 1
         End If
 
         Dim DX As Single
@@ -42,9 +42,9 @@ Partial Public Class Form1
         Dim DY As Single
         DY = a0 / 4
 
-        strWidth = x0 - DX
-        Dim strHeight As Single
-        strHeight = y0 + DY
+        strX = x0 - DX
+        Dim strY As Single
+        strY = y0 + DY
 
         Dim y10, x10, x20, y20, x30, y30, x40, y40 As Single
 
@@ -65,7 +65,7 @@ Partial Public Class Form1
         pic0.DrawLine(linePen, xRot(x0, y0, x10, y10, -Ang1), yRot(x0, y0, x10, y10, -Ang1), xRot(x0, y0, x20, y20, -Ang1), yRot(x0, y0, x20, y20, -Ang1))
         pic0.DrawLine(linePen, xRot(x0, y0, x10, y10, -Ang1), yRot(x0, y0, x10, y10, -Ang1), xRot(x0, y0, x30, y30, -Ang1), yRot(x0, y0, x30, y30, -Ang1))
         pic0.DrawLine(linePen, xRot(x0, y0, x40, y40, -Ang1), yRot(x0, y0, x40, y40, -Ang1), xRot(x0, y0, x20, y20, -Ang1), yRot(x0, y0, x20, y20, -Ang1))
-        If What = 1 Then
+        If arrowsInside = 1 Then
             x30 = x10 + scl * Math.Cos(ang3)
             y30 = y10 - scl * Math.Sin(ang3)
             pic0.DrawLine(linePen, xRot(x0, y0, x10, y10, -Ang1), yRot(x0, y0, x10, y10, -Ang1), xRot(x0, y0, x30, y30, -Ang1), yRot(x0, y0, x30, y30, -Ang1))
@@ -112,7 +112,7 @@ Partial Public Class Form1
         ' The label is placed near the center by a0 / 4 offsets and is never rotated with the
         ' line.
         Dim strFont As Font = New Font("times new roman", 9, FontStyle.Regular)
-        pic0.DrawString(str0, strFont, Brushes.Black, strWidth, strHeight)
+        pic0.DrawString(str0, strFont, Brushes.Black, strX, strY)
         strFont.Dispose()
         linePen.Dispose()
 
