@@ -270,7 +270,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub bnHelp_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnHelp.Click
+    Private Sub bnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnHelp.Click
         Dim f As Help = New Help
         f.Show()
     End Sub
