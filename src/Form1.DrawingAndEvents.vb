@@ -206,14 +206,14 @@ Partial Public Class Form1
     Private Sub bnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnEdit.Click
 
         If Not ckMore0(txtrs.Text) Then
-            set0()
-            ' Writing to the box raises its TextChanged, which calls set0 again.
+            clearMess0()
+            ' Writing to the box raises its TextChanged, which calls clearMess0 again.
             txtrs.Text = "Input N/A"
             Exit Sub
         End If
 
         If Not ckMore0(txths.Text) Then
-            set0()
+            clearMess0()
             txths.Text = "Input N/A"
             Exit Sub
 
@@ -240,7 +240,7 @@ Partial Public Class Form1
         End If
 
         ckSoilH0()
-        set0()
+        clearMess0()
         showLV0()
 
 
@@ -265,7 +265,7 @@ Partial Public Class Form1
         hs(i - 1) = 0
 
         NSoil = i - 1
-        set0()
+        clearMess0()
         showLV0()
 
     End Sub
@@ -276,91 +276,91 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Every input handler calls set0, so results are reset whenever a value they depend on
-    ''' changes.
+    ''' Every input handler calls clearMess0, so a message about the old inputs never stays after
+    ''' one of them changes.
     ''' </summary>
     Private Sub txtNx_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNx.TextChanged
-        set0()
+        clearMess0()
 
     End Sub
 
     Private Sub txtNy_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNy.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtNz_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNz.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtWx_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtWx.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub optWater_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optWater.CheckedChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub optSoil_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optSoil.CheckedChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub ddlLay_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ddlLay.SelectedIndexChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtrs_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtrs.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txths_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txths.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtWy_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtWy.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txthw_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txthw.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txttw_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txttw.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtLx_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLx.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtLy_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLy.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtts_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtts.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtEc_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEc.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub txtk0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtk0.TextChanged
-        set0()
+        clearMess0()
     End Sub
     Private Sub txtq_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtq.TextChanged
-        set0()
+        clearMess0()
     End Sub
     Private Sub txtkc_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtkc.TextChanged
-        set0()
+        clearMess0()
     End Sub
     Private Sub txtu_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtu.TextChanged
-        set0()
+        clearMess0()
     End Sub
     Private Sub txtha_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtha.TextChanged
-        set0()
+        clearMess0()
     End Sub
     Private Sub txtrc_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtrc.TextChanged
-        set0()
+        clearMess0()
     End Sub
 
     Private Sub bnInput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnInput.Click

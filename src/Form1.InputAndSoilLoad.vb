@@ -3,7 +3,7 @@ Partial Public Class Form1
 
     '--ts & tw not only at the walls...
 
-    Private Sub set0()
+    Private Sub clearMess0()
         mess0.Text = ""
     End Sub
     ''' <summary>
@@ -14,74 +14,74 @@ Partial Public Class Form1
         ckInput0 = False
 
         If ckMore0(txtWx.Text) = False Then
-            set0()
+            clearMess0()
             txtWx.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtWy.Text) = False Then
-            set0()
+            clearMess0()
             txtWy.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txthw.Text) = False Then
-            set0()
+            clearMess0()
             txthw.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txttw.Text) = False Then
-            set0()
+            clearMess0()
             txttw.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtLx.Text) = False Then
-            set0()
+            clearMess0()
             txtLx.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtLy.Text) = False Then
-            set0()
+            clearMess0()
             txtLy.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtts.Text) = False Then
-            set0()
+            clearMess0()
             txtts.Text = "Input N/A"
             Exit Function
         End If
 
         If ckMoreE0(txtrc.Text) = False Then
-            set0()
+            clearMess0()
             txtrc.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtkc.Text) = False Then
-            set0()
+            clearMess0()
             txtkc.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtEc.Text) = False Then
-            set0()
+            clearMess0()
             txtEc.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtu.Text) = False Then
-            set0()
+            clearMess0()
             txtu.Text = "Input N/A"
             Exit Function
         End If
 
         If ckMore0(txtha.Text) = False Then
-            set0()
+            clearMess0()
             txtha.Text = "Input N/A"
             Exit Function
         End If
         If ckMore0(txtk0.Text) = False Then
-            set0()
+            clearMess0()
             txtk0.Text = "Input N/A"
             Exit Function
         End If
         If ckMoreE0(txtq.Text) = False Then
-            set0()
+            clearMess0()
             txtq.Text = "Input N/A"
             Exit Function
         End If
@@ -108,7 +108,7 @@ Partial Public Class Form1
         ' Mesh counts are checked only once the shape is accepted, so a mesh error is not reported
         ' while a shape error remains.
         If ckMore0(txtNx.Text) = False Then
-            set0()
+            clearMess0()
             txtNx.Text = "Input N/A"
             Exit Function
         End If
@@ -117,7 +117,7 @@ Partial Public Class Form1
             Exit Function
         End If
         If ckMore0(txtNy.Text) = False Then
-            set0()
+            clearMess0()
             txtNy.Text = "Input N/A"
             Exit Function
         End If
@@ -126,7 +126,7 @@ Partial Public Class Form1
             Exit Function
         End If
         If ckMore0(txtNz.Text) = False Then
-            set0()
+            clearMess0()
             txtNz.Text = "Input N/A"
             Exit Function
         End If
