@@ -589,7 +589,7 @@ Partial Public Class Form1
     ''' j), (i+1, j), (i+1, j+1), (i, j+1). contour must be ascending, because only contour(0) and
     ''' contour(nc - 1) bound the cell test. With nc = 0 nothing is drawn.
     ''' </summary>
-    Public Function Conrec(ByVal pic0 As System.Drawing.Graphics, ByVal z(,) As Single, ByVal x() As Single, ByVal y() As Single, ByVal nc As Integer, ByVal contour() As Single, ByVal ilb As Integer, ByVal iub As Integer, ByVal jlb As Integer, ByVal jub As Integer)
+    Public Sub Conrec(ByVal pic0 As System.Drawing.Graphics, ByVal z(,) As Single, ByVal x() As Single, ByVal y() As Single, ByVal nc As Integer, ByVal contour() As Single, ByVal ilb As Integer, ByVal iub As Integer, ByVal jlb As Integer, ByVal jub As Integer)
         '
         '  z        ==> two dimensional array containing the data to be contoured
         '  x        ==> an array dimensioned x[ilb..iub] containing the x coordinates
@@ -793,7 +793,7 @@ Partial Public Class Form1
             Next
         End If
         pen0.Dispose()
-    End Function
+    End Sub
     Public Function Min99(ByVal v1 As Double, ByVal v2 As Double) As Double
         If v1 < v2 Then Return v1 Else Return v2
     End Function
