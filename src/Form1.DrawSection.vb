@@ -165,7 +165,6 @@ Partial Public Class Form1
                 ' The same key fills both oForce (five values per node) and doActForce (three per
                 ' node) for this surface.
                 Call getForces0("XY", oForce, doActForce)
-                'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
                 If ddlCase.SelectedIndex = 3 Then
                     ' Seeds the range with the value at Node3 of the second slab element, element
                     ' 2*Nx*Nz + 2*Ny*Nz + 2 (72 with the example counts). That node lies on this
@@ -559,7 +558,6 @@ Partial Public Class Form1
                 nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("YZ0", xDef)
                 Call getForces0("YZ0", oForce, doActForce)
-                'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
                 If ddlCase.SelectedIndex = 3 Then
                     ' Same seeding rule as the slab: Node3 of the second element of this wall,
                     ' element 2*Nx*Nz + Ny*Nz + 2 (57 with the example counts).
@@ -882,7 +880,6 @@ Partial Public Class Form1
                 nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("XZ", xDef)
                 Call getForces0("XZ", oForce, doActForce)
-                'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
                 If ddlCase.SelectedIndex = 3 Then
                     ' The seed here is Node1 of the first element of this wall, element Nx*Nz +
                     ' Ny*Nz + 1 (36 with the example counts). It lies on this wall, so the
@@ -1200,7 +1197,6 @@ Partial Public Class Form1
                 nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("YZ", xDef)
                 Call getForces0("YZ", oForce, doActForce)
-                'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
                 If ddlCase.SelectedIndex = 3 Then
                     ' Seed: Node3 of element Nx*Nz + 2, the second element of this wall (22 with
                     ' the example counts).
@@ -1514,7 +1510,6 @@ Partial Public Class Form1
                 nNode = getNodeElement0(xe, ye, ze, NodeNumber, Node1, Node2, Node3, Node4)
                 Call getDef0("XZ0", xDef)
                 Call getForces0("XZ0", oForce, doActForce)
-                'Instead of finding max,min,mean,(for Iteration 0, there is steep different inside the section of Axis Z), finding min max of fixed end.
                 If ddlCase.SelectedIndex = 3 Then
                     ' Seed: Node1 of element 1, the first element of the mesh.
                     aMax = xDef(Node1(1 - 1) - 1)
