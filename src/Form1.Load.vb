@@ -143,11 +143,11 @@ Partial Public Class Form1
         ' Rows run from layer NSoil down to 1, so with NSoil = 2 the top row is layer 2 (18, 2.2).
         ' The 1-based layer i reads array slot i - 1.
         For i = NSoil To 1 Step -1
-            Dim unew As New ListViewItem
-            unew.Text = CStr(i)
-            unew.SubItems.Add(CStr(rs(i - 1)))
-            unew.SubItems.Add(CStr(hs(i - 1)))
-            lvSoil.Items.Add(unew)
+            Dim row As New ListViewItem
+            row.Text = CStr(i)
+            row.SubItems.Add(CStr(rs(i - 1)))
+            row.SubItems.Add(CStr(hs(i - 1)))
+            lvSoil.Items.Add(row)
         Next
 
     End Sub
